@@ -896,7 +896,24 @@ Public Class ImageFilesOperator
   ByVal srcmember As Integer,
   ByVal destmember As Integer) As Boolean
 
-    Return False
+    Try
+      ' The property type is not given, so the file of every type symbol is looked for. Each image
+      ' that exists is copied under the destination identity, replacing a file already there; the
+      ' movie (index 10) has no image file and is left out.
+      For cnt As Integer = 0 To MaxCount - 1
+        Dim imgname As String = SelectImageName(cnt)
+        If imgname = String.Empty OrElse cnt = 10 Then Continue For
+        For syubetu As Integer = 0 To 4
+          Dim strSrcFile As String = GetImagePath(srcIdentity, syubetu, imgname, srcbunrui, srcpubs(cnt), srcmember, False)
+          If File.Exists(strSrcFile) Then
+            File.Copy(strSrcFile, GetImagePath(destIdentity, syubetu, imgname, destbunrui, destpubs(cnt), destmember, False), True)
+          End If
+        Next
+      Next
+      Return True
+    Catch ex As Exception
+      Logger.WarnOut("[ImageFilesOperator][CopyAll->Catch]", ex, Nothing, "", 0) : Throw ex
+    End Try
   End Function
 
   ''' <summary>
@@ -915,7 +932,20 @@ Public Class ImageFilesOperator
   ''' <param name="member">会員番号</param>
   Public Function DeleteAll(ByVal identity As Integer, ByVal bunrui As Integer, ByVal pubs() As Boolean, ByVal member As Integer) As Boolean
 
-    Return False
+    Try
+      ' As in CopyAll, the image of every type symbol is deleted where it exists.
+      For cnt As Integer = 0 To MaxCount - 1
+        Dim imgname As String = SelectImageName(cnt)
+        If imgname = String.Empty OrElse cnt = 10 Then Continue For
+        For syubetu As Integer = 0 To 4
+          Dim strFile As String = GetImagePath(identity, syubetu, imgname, bunrui, pubs(cnt), member, False)
+          If File.Exists(strFile) Then File.Delete(strFile)
+        Next
+      Next
+      Return True
+    Catch ex As Exception
+      Logger.WarnOut("[ImageFilesOperator][DeleteAll->Catch]", ex, Nothing, "", 0) : Throw ex
+    End Try
   End Function
 
   ''' <summary>
