@@ -66,7 +66,7 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
-    Public Sub ReadOnlyTextBoxHidesItsMenuAndKeepsItsText()
+    Public Sub ReadOnlyTextBoxSwapsItsMenu()
         Dim box As RLTextBox = Add(New RLTextBox() With {.Text = "固定"})
         box.ReadOnly = True
         Assert.True(box.ReadOnly)

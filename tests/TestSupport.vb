@@ -114,3 +114,22 @@ Public Module TestHelpers
         Next
     End Sub
 End Module
+
+''' <summary>
+''' An SQLite property database made from stubs/schema.sql, as the README tells users to make one.
+''' </summary>
+Public Module TestDatabase
+    Public Const SERIES_RALVOVIK As String = "NLSBD2TT5E05GLC0QBS5"
+
+    Public Function Create(ByVal file As String, ParamArray statements As String()) As String
+        Dim schema As String = IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(TestDatabase).Assembly.Location), "schema.sql"))
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & file)
+            cn.Open()
+            Using cmd As Mono.Data.Sqlite.SqliteCommand = cn.CreateCommand()
+                cmd.CommandText = schema & String.Join(";" & vbLf, statements)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Return file
+    End Function
+End Module

@@ -14,7 +14,7 @@ Public Class clsIniFileRead
     Shared Function GetPrivateProfileString(ByVal lpAppName As String, _
                                         ByVal lpKeyName As String, _
                                         ByVal lpDefault As String, _
-                                        ByVal lpReturnedString As String, _
+                                        ByVal lpReturnedString As System.Text.StringBuilder, _
                                         ByVal nSize As Integer, _
                                         ByVal lpFileName As String) As Integer
     End Function
@@ -38,13 +38,13 @@ Public Class clsIniFileRead
     Default Public ReadOnly Property GetIniKeyString(ByVal lpAppName As String, _
                                             ByVal lpKeyName As String, Optional ByVal nDefault As String = "") As String
         Get
-            Dim retString As String
+            Dim retString As System.Text.StringBuilder
             'バッファの確保
-            retString = Space(255)
+            retString = New System.Text.StringBuilder(255)
 
-            GetPrivateProfileString(lpAppName, lpKeyName, nDefault, retString, Len(retString), fileName)
+            GetPrivateProfileString(lpAppName, lpKeyName, nDefault, retString, retString.Capacity, fileName)
             'Nullまで取り出し
-            GetIniKeyString = Left(retString, InStr(retString, vbNullChar) - 1)
+            GetIniKeyString = retString.ToString()
 
 
         End Get

@@ -35,7 +35,7 @@ Public Class IniProfile
     End Function
 
     <DllImport("KERNEL32", EntryPoint:="WritePrivateProfileSectionA", ExactSpelling:=True, SetLastError:=True, CharSet:=CharSet.Ansi)> _
-    Private Shared Function WritePrivateProfileSection(ByVal lpApplicationName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+    Private Shared Function WritePrivateProfileSection(ByVal lpApplicationName As String, ByVal lpString As Byte(), ByVal lpFileName As String) As Integer
     End Function
 #End Region
 
@@ -318,7 +318,9 @@ Public Class IniProfile
             Throw New ArgumentOutOfRangeException("パラメータが不正です。")
         End If
         '文字列に変換
-        Dim setBuffer As String = String.Join(vbNullChar, Value)
+        ' Passed as ANSI bytes, like the section read above, so the nulls between the entries and the
+        ' two that end the list reach the API whole (a marshaled String may stop at the first null).
+        Dim setBuffer As Byte() = System.Text.Encoding.Default.GetBytes(String.Join(vbNullChar, Value) & vbNullChar & vbNullChar)
         'iniファイルに書き込み
         Return WritePrivateProfileSection(_applicationName, setBuffer, _
                                    _filePath)

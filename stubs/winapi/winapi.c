@@ -191,7 +191,8 @@ int WritePrivateProfileString(const char *app, const char *key, const char *valu
     start = find_section(&ini, app, &end);
     if (key == NULL) {
         if (start >= 0) {
-            for (i = start; i < ini.count && (i == start || !is_section(ini.lines[i], NULL)); ) ini_remove(&ini, i);
+            ini_remove(&ini, start);
+            while (start < ini.count && !is_section(ini.lines[start], NULL)) ini_remove(&ini, start);
         }
     } else {
         int at = -1;
