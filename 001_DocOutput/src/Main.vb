@@ -485,7 +485,7 @@ Public Class Main
 
         ' When no Excel.Application ProgID is registered, saving is disabled: the save buttons of
         ' both report viewers and btnOutXlsx are hidden.
-        If System.Type.GetTypeFromProgID(EXCELNAME) Is Nothing Then
+        If Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(EXCELNAME) Is Nothing Then
             'Officeがインストールされていないときの処理
             lblExcelInfo.Visible = True
 
@@ -612,7 +612,7 @@ Public Class Main
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ComboBox5_TextChanged(sender As Object, e As EventArgs) Handles ComboBox5.TextChanged
+    Private Sub ComboBox5_TextChanged(sender As Object, e As EventArgs) Handles ComboBox5.SelectedIndexChanged
 
         ' The item order in ComboBox5 (売買版, 賃貸版) must match the EnumSoftMode values. The index is
         ' stored as the mode here, and ControlInit and btnConSet_Click write the mode back as the
@@ -712,7 +712,7 @@ Public Class Main
 
         '見積書データ取得
         dt = New DataTable
-        Using Da As New OleDbDataAdapter(clsSQL.GetEstSQL(Val(txtEstNo.Text), True), _builder.ConnectionString)
+        Using Da As New OleDbDataAdapter(clsSQL.GetEstItemSQL(Val(txtEstNo.Text), True), _builder.ConnectionString)
             Da.Fill(dt)
         End Using
 
@@ -722,7 +722,7 @@ Public Class Main
         If dt.Rows.Count = 1 Then
             currentR = dt.Rows(0)
         Else
-            Using Da As New OleDbDataAdapter(clsSQL.GetEstSQL(Val(txtEstNo.Text), False), _builder.ConnectionString)
+            Using Da As New OleDbDataAdapter(clsSQL.GetEstItemSQL(Val(txtEstNo.Text), False), _builder.ConnectionString)
                 Da.Fill(dt)
             End Using
             If dt.Rows.Count = 1 Then

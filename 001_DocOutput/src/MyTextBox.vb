@@ -50,7 +50,7 @@ Public Class MyTextBox
     Protected Overridable Sub OnChar(e As KeyPressEventArgs)
         ' Control characters such as backspace always pass.
         If Char.IsControl(e.KeyChar) Then
-        ElseIf Not HasPermitChars(e.KeyChar, Me.PermitChars, InputText) Then
+        ElseIf Not HasPermitChars(e.KeyChar, Me.PermitChars, Me.Text) Then
             e.Handled = True
         End If
     End Sub
@@ -61,8 +61,8 @@ Public Class MyTextBox
         Dim stPasteString As String = TryCast(Windows.Forms.Clipboard.GetDataObject().GetData(DataFormats.Text), String)
         If stPasteString IsNot Nothing Then
             ' Keeps at most one point: pasting "1.2.3" with digits and "." permitted and no point
-            ' in InputText gives "1.23".
-            Me.SelectedText = MyTextBox.GetPermitedString(stPasteString, Me.PermitChars, InputText)
+            ' in the box gives "1.23".
+            Me.SelectedText = MyTextBox.GetPermitedString(stPasteString, Me.PermitChars, Me.Text)
         End If
     End Sub
 #End Region
@@ -74,8 +74,8 @@ Public Class MyTextBox
         For Each chPermit As Char In chPermits
             If chTarget = chPermit Then
                 If chTarget = "."c Then
-                    ' The one-point rule reads InputText, not Text, so callers must keep it
-                    ' current; Nothing counts as no point.
+                    ' The one-point rule reads the text already in the box; Nothing counts as no
+                    ' point.
                     If InStr(strInputText, ".") = 0 Then
                         Return True
                     End If

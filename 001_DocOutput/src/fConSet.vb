@@ -64,7 +64,7 @@ Partial Public Class fConSet
 
     Private Sub ConSetForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ComboBox5.Visible = My.Application.Controller.blnFirstFlag
-        ' Setting SelectedIndex raises TextChanged, which sets SoftMode and shows the matching
+        ' Setting SelectedIndex raises SelectedIndexChanged, which sets SoftMode and shows the matching
         ' group.
         ComboBox5.SelectedIndex = CType(My.Application.Controller.SoftMode, Integer)
         DataInit()
@@ -144,7 +144,7 @@ Partial Public Class fConSet
     End Function
 
 
-    Private Sub ComboBox5_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox5.TextChanged
+    Private Sub ComboBox5_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox5.SelectedIndexChanged
         ' The index is cast directly, so item order must match the enum values.
         My.Application.Controller.SoftMode = CType(ComboBox5.SelectedIndex, clsDocOutPutCommon.EnumSoftMode)
 

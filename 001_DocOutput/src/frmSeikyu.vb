@@ -11,7 +11,7 @@ Public Class frmSeikyu
         XlsxReportCtrl1.FileName = Application.StartupPath + "\請求書原本.xlsx"
 
         '// Excelのインストール確認(レジストリのチェック)
-        If Type.GetTypeFromProgID("Excel.Application") Is Nothing Then
+        If Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Excel.Application") Is Nothing Then
             ' Without Excel the Excel-save button is disabled and the preview's save button is
             ' hidden, as Label1 tells the user.
             btnOutXls.Enabled = False

@@ -379,6 +379,7 @@ Namespace VBReportCore
                 grid.Dock = DockStyle.Fill
                 grid.ReadOnly = True
                 grid.AllowUserToAddRows = False
+                grid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
                 Dim size As Size = _owner.MaxData()
                 For c As Integer = 0 To size.Width
                     grid.Columns.Add("C" & c, CellReference.ConvertNumToColString(c))
