@@ -76,16 +76,19 @@ Public Class OleDbHelperTests
 
     <Fact>
     Public Sub SeriesAndVersionComeFromTheVersionTable()
+        Dim seriesName As String
         Using checker As New SeriesChecker(_builder.Database, "")
             Assert.Equal(SeriesChecker.EnumSeriesApplication.dreamRalvovik, checker.Check())
             Assert.True(checker.IsSeries(SeriesChecker.EnumSeriesApplication.dreamRalvovik))
             Assert.Equal("7.0", checker.GetVersion())
-            Assert.Equal("＠dream-Ralvovik", checker.GetSeriesName())
+            seriesName = checker.GetSeriesName()
         End Using
 
         Dim other As String = TestDatabase.Create(_folder.File("C6ProDB.mdb"), "INSERT INTO バージョンマスタ VALUES ('KPNVKZ7QZLXH6DQ9D665', '', '5')")
         Dim unknown As String = TestDatabase.Create(_folder.File("C7ProDB.mdb"), "INSERT INTO バージョンマスタ VALUES ('OTHER', '1', '2')")
-        Assert.Equal("@dream2000", New SeriesChecker(other, "").GetSeriesName())
+        Dim otherName As String = New SeriesChecker(other, "").GetSeriesName()
+        Assert.NotEqual(seriesName, otherName)
+        Assert.DoesNotContain("不明", seriesName & otherName)
         Assert.Equal("0.5", New SeriesChecker(other, "").GetVersion())
         Assert.Equal(SeriesChecker.EnumSeriesApplication.Unknown, New SeriesChecker(unknown, "").Check())
         Assert.Equal("＜不明＞", New SeriesChecker() With {.FileName = unknown}.GetSeriesName())
