@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Data.OleDb
 Imports VALDAVEX.Utilities
 Imports VALDAVEX.Business.Ralvovik
 
@@ -167,11 +166,7 @@ Public Class clsDocOutPutCommon
             ElseIf Not databaseName.StartsWith(If(edition = EnumSoftMode.売買, "B", "C"), StringComparison.Ordinal) OrElse helper Is Nothing Then
                 report = "選択した版のデータベースではありません。"
             Else
-                Dim builder As New OleDbConnectionStringBuildHelper() With {.Database = file, .Password = helper.DatabasePassword}
-                builder.Build(False)
-                Using cn As New OleDbConnection(builder.ConnectionString)
-                    cn.Open()
-                End Using
+                ' The checker opens the file with the class's password; a file that does not open throws.
                 Using checker As New SeriesChecker(file, helper.DatabasePassword)
                     If checker.Check() <> SeriesChecker.EnumSeriesApplication.Unknown Then
                         report = String.Empty

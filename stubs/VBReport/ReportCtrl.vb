@@ -52,6 +52,9 @@ Namespace VBReportCore
 
         Friend MustOverride ReadOnly Property Options As ReportOptionBase
 
+        ''' <summary>The line colour of the shapes that Cell(...).Drawing adds.</summary>
+        Friend Property DrawingLineColor As Color = Color.Black
+
         Friend ReadOnly Property Workbook As IWorkbook
             Get
                 If _workbook Is Nothing Then Throw New InvalidOperationException("Start.File has not opened a template.")
@@ -202,12 +205,20 @@ Namespace VBReportCore
         Friend Sub New(ByVal owner As ReportCtrlBase, ByVal area As CellRangeAddress)
             _owner = owner
             _area = area
-            Attr = New CellAttr(owner, Me)
-            Drawing = New CellDrawing(owner, area)
         End Sub
 
+        ''' <summary>Made on use, as Pos and Cell make a range for every cell they read.</summary>
         Public ReadOnly Property Attr As CellAttr
+            Get
+                Return New CellAttr(_owner, Me)
+            End Get
+        End Property
+
         Public ReadOnly Property Drawing As CellDrawing
+            Get
+                Return New CellDrawing(_owner, _area)
+            End Get
+        End Property
 
         Friend Iterator Function Cells(ByVal create As Boolean) As IEnumerable(Of ICell)
             Dim sheet As ISheet = _owner.Sheet
@@ -281,7 +292,8 @@ Namespace VBReportCore
     End Class
 
     ''' <summary>
-    ''' Shapes drawn over a range: LineColor applies to the shapes added next, Init resets it.
+    ''' Shapes drawn over a range. LineColor belongs to the control, so a colour set through one
+    ''' Cell(...).Drawing applies to the shapes added next through any other; Init resets it.
     ''' </summary>
     Public Class CellDrawing
         Private ReadOnly _owner As ReportCtrlBase
@@ -292,7 +304,14 @@ Namespace VBReportCore
             _area = area
         End Sub
 
-        Public Property LineColor As Color = Color.Black
+        Public Property LineColor As Color
+            Get
+                Return _owner.DrawingLineColor
+            End Get
+            Set(ByVal value As Color)
+                _owner.DrawingLineColor = value
+            End Set
+        End Property
 
         ''' <summary>
         ''' Adds a shape covering the range, its corners moved by the offsets (in EMU). The shape takes
