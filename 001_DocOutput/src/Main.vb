@@ -52,10 +52,10 @@ Public Class Main
 
         Using frm As New fConSet
             If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                ' When blnFirstFlag is set, the edition combo is realigned with SoftMode, and a
-                ' change in its text reconnects through ComboBox5_TextChanged. Otherwise only the
-                ' database configuration is reloaded.
-                If My.Application.Controller.blnFirstFlag = True Then
+                ' When blnFirstFlag is set and the edition changed, the edition combo is realigned
+                ' with SoftMode, and its index change reconnects through ComboBox5_TextChanged.
+                ' Otherwise only the database configuration is reloaded.
+                If My.Application.Controller.blnFirstFlag = True AndAlso ComboBox5.SelectedIndex <> My.Application.Controller.SoftMode Then
                     ComboBox5.SelectedIndex = My.Application.Controller.SoftMode
                 Else
                     ResetDBConfigration()
