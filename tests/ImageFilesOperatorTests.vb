@@ -115,15 +115,23 @@ Public Class ImageFilesOperatorTests
         Touch("B_jpeg\0\t12p0.jpg")
         Touch("B_html\0\")
         Touch("B_html\4\")
+        Touch("B_jpeg\a\t12pa.mp4", "movie")
+        Touch("B_jpeg\a\t12pax.htm", "<param name=""Album"" value=""t12pa.mp4"">")
+        Touch("B_html\a\")
 
         Assert.True(_op.CopyAll(12, 40, 0, 0, _none, _all, 0, 0))
         Assert.Equal("photo", File.ReadAllText(Path.Combine(_folder.Path, "B_html/4/t40p4.jpg")))
         Assert.True(Exists("B_jpeg\0\t40p0.jpg"))
         Assert.True(Exists("B_jpeg\4\t12p4.jpg"))
+        Assert.Equal("movie", File.ReadAllText(Path.Combine(_folder.Path, "B_html/a/t40pa.mp4")))
+        Assert.Equal("<param name=""Album"" value=""t40pa.mp4"">", File.ReadAllText(Path.Combine(_folder.Path, "B_html/a/t40pax.htm")))
 
         Assert.True(_op.DeleteAll(12, 0, _none, 0))
         Assert.False(Exists("B_jpeg\4\t12p4.jpg"))
         Assert.False(Exists("B_jpeg\0\t12p0.jpg"))
+        Assert.False(Exists("B_jpeg\a\t12pa.mp4"))
+        Assert.False(Exists("B_jpeg\a\t12pax.htm"))
         Assert.True(Exists("B_html\4\t40p4.jpg"))
+        Assert.True(Exists("B_html\a\t40pa.mp4"))
     End Sub
 End Class

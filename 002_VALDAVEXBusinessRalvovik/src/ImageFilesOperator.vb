@@ -196,9 +196,10 @@ Public Class ImageFilesOperator
 
     Dim symbol As String = BusinessConverter.ToSymbolString(syubetu, BusinessEnumConstants.EnumEditionType.売買)
     Dim folder As String = Me.GetMoviePath(identity, syubetu, bunrui, pubs, member, True)
-    Dim keyword As String = String.Concat(symbol, identity.ToString, "*pa.*")
-    ' Directory.GetFiles throws when the folder does not exist. "*pa.*" needs "pa" directly before
-    ' a dot, so the browse file "...pax.htm" does not match. With no match the result is an empty
+    Dim keyword As String = String.Concat(symbol, identity.ToString, "pa.*")
+    ' Directory.GetFiles throws when the folder does not exist. "pa.*" needs "pa" directly after
+    ' the number and before a dot, so neither the browse file "...pax.htm" nor another property
+    ' whose number starts with the same digits matches. With no match the result is an empty
     ' string; with several matches, the first one listed is returned.
     Dim values As String() = Directory.GetFiles(folder, keyword, SearchOption.TopDirectoryOnly)
     Dim retval As String = String.Empty
@@ -256,7 +257,7 @@ Public Class ImageFilesOperator
 
     Dim symbol As String = BusinessConverter.ToSymbolString(syubetu, BusinessEnumConstants.EnumEditionType.売買)
     Dim folder As String = Me.GetBrowsePath(identity, syubetu, bunrui, pubs, member, True)
-    Dim keyword As String = String.Concat(symbol, identity.ToString, "*pax.htm*")
+    Dim keyword As String = String.Concat(symbol, identity.ToString, "pax.htm*")
     Dim values As String() = Directory.GetFiles(folder, keyword, SearchOption.TopDirectoryOnly)
     Dim retval As String = String.Empty
     Dim value As String
@@ -899,14 +900,29 @@ Public Class ImageFilesOperator
     Try
       ' The property type is not given, so the file of every type symbol is looked for. Each image
       ' that exists is copied under the destination identity, replacing a file already there; the
-      ' movie (index 10) has no image file and is left out.
+      ' movie (index 10) and its browse file go to the destination's movie folder, as in Rename.
       For cnt As Integer = 0 To MaxCount - 1
         Dim imgname As String = SelectImageName(cnt)
-        If imgname = String.Empty OrElse cnt = 10 Then Continue For
+        If imgname = String.Empty Then Continue For
         For syubetu As Integer = 0 To 4
-          Dim strSrcFile As String = GetImagePath(srcIdentity, syubetu, imgname, srcbunrui, srcpubs(cnt), srcmember, False)
-          If File.Exists(strSrcFile) Then
-            File.Copy(strSrcFile, GetImagePath(destIdentity, syubetu, imgname, destbunrui, destpubs(cnt), destmember, False), True)
+          If cnt = 10 Then
+            Dim strSrcFile As String = GetMoviePath(srcIdentity, syubetu, srcbunrui, srcpubs(cnt), srcmember, False)
+            If File.Exists(strSrcFile) Then
+              Dim destpath As String = GetMoviePath(destIdentity, syubetu, destbunrui, destpubs(cnt), destmember, True)
+              File.Copy(strSrcFile, Path.Combine(destpath, GetMovieFile(destIdentity, syubetu, strSrcFile)), True)
+              strSrcFile = GetBrowsePath(srcIdentity, syubetu, srcbunrui, srcpubs(cnt), srcmember, False)
+              If File.Exists(strSrcFile) Then
+                Dim strDestFile As String = Path.Combine(destpath, GetBrowseFile(destIdentity, syubetu, strSrcFile))
+                File.Copy(strSrcFile, strDestFile, True)
+                ' The copied browse file is pointed at the copied movie.
+                RewriteHtmlFile(destIdentity, syubetu, destbunrui, destpubs(cnt), destmember, strDestFile)
+              End If
+            End If
+          Else
+            Dim strSrcFile As String = GetImagePath(srcIdentity, syubetu, imgname, srcbunrui, srcpubs(cnt), srcmember, False)
+            If File.Exists(strSrcFile) Then
+              File.Copy(strSrcFile, GetImagePath(destIdentity, syubetu, imgname, destbunrui, destpubs(cnt), destmember, False), True)
+            End If
           End If
         Next
       Next
@@ -933,13 +949,18 @@ Public Class ImageFilesOperator
   Public Function DeleteAll(ByVal identity As Integer, ByVal bunrui As Integer, ByVal pubs() As Boolean, ByVal member As Integer) As Boolean
 
     Try
-      ' As in CopyAll, the image of every type symbol is deleted where it exists.
+      ' As in CopyAll, the image of every type symbol is deleted where it exists, and the movie with
+      ' its browse file.
       For cnt As Integer = 0 To MaxCount - 1
         Dim imgname As String = SelectImageName(cnt)
-        If imgname = String.Empty OrElse cnt = 10 Then Continue For
+        If imgname = String.Empty Then Continue For
         For syubetu As Integer = 0 To 4
-          Dim strFile As String = GetImagePath(identity, syubetu, imgname, bunrui, pubs(cnt), member, False)
+          Dim strFile As String = If(cnt = 10, GetMoviePath(identity, syubetu, bunrui, pubs(cnt), member, False), GetImagePath(identity, syubetu, imgname, bunrui, pubs(cnt), member, False))
           If File.Exists(strFile) Then File.Delete(strFile)
+          If cnt = 10 Then
+            strFile = GetBrowsePath(identity, syubetu, bunrui, pubs(cnt), member, False)
+            If File.Exists(strFile) Then File.Delete(strFile)
+          End If
         Next
       Next
       Return True
