@@ -167,7 +167,11 @@ int GetPrivateProfileString(const char *app, const char *key, const char *def, c
     if (ret == NULL || size <= 0) return 0;
     if (app != NULL && key != NULL && find_value(app, key, file, value, sizeof value)) src = value;
     len = (int)strlen(src);
-    if (len > size - 1) len = size - 1;
+    /* A longer value is cut at the last whole UTF-8 character that fits. */
+    if (len > size - 1) {
+        len = size - 1;
+        while (len > 0 && ((unsigned char)src[len] & 0xC0) == 0x80) len--;
+    }
     memcpy(ret, src, (size_t)len);
     ret[len] = '\0';
     return len;
