@@ -56,22 +56,24 @@ Public Class OleDbHelperTests
         cn.Open()
         Dim adapter As Object = Activator.CreateInstance(oledb.GetType("System.Data.OleDb.OleDbDataAdapter"), "SELECT * FROM 業者マスタ", cn)
         Dim insert As Object = cn.CreateCommand()
-        insert.CommandText = "INSERT INTO 業者マスタ (業者番号, 業者名) VALUES (4, '取消')"
+        insert.CommandText = "INSERT INTO 業者マスタ (業者番号, 業者名) VALUES (4, '確定')"
         Dim commands As Array = Array.CreateInstance(insert.GetType(), 1)
         commands.SetValue(insert, 0)
         Dim tx As Object = cn.BeginTransaction()
         OleDbTAHelper.SetTransaction(adapter, commands, tx)
         Assert.Same(tx, adapter.SelectCommand.Transaction)
+        Assert.Same(tx, insert.Transaction)
         insert.ExecuteNonQuery()
+        tx.Commit()
 
-        ' The helper queries through the given open connection, inside its transaction; disposing
-        ' the connection uncommitted drops the insert.
+        ' The helper queries through the given open connection; the committed insert is kept after
+        ' the connection is disposed.
         OleDbDataHelper.Connection = cn
         Assert.Equal(2, OleDbDataHelper.SelectQuery("SELECT * FROM 業者マスタ").Rows.Count)
         OleDbTAHelper.Dispose(adapter, cn, commands)
         OleDbTAHelper.Dispose(Nothing, Nothing, Nothing)
         OleDbDataHelper.ConnectionString = _builder.ConnectionString
-        Assert.Equal(1, OleDbDataHelper.SelectQuery("SELECT * FROM 業者マスタ").Rows.Count)
+        Assert.Equal(2, OleDbDataHelper.SelectQuery("SELECT * FROM 業者マスタ").Rows.Count)
     End Sub
 
     <Fact>

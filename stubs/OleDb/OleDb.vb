@@ -14,9 +14,6 @@ Namespace Global.System.Data.OleDb
         Private _connectionString As String = String.Empty
         Friend ReadOnly Inner As New SqliteConnection()
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal connectionString As String)
             Me.ConnectionString = connectionString
         End Sub
@@ -76,6 +73,14 @@ Namespace Global.System.Data.OleDb
 
         Friend Sub New(ByVal inner As SqliteTransaction)
             Me.Inner = inner
+        End Sub
+
+        Public Sub Commit()
+            Inner.Commit()
+        End Sub
+
+        Public Sub Rollback()
+            Inner.Rollback()
         End Sub
     End Class
 
