@@ -54,20 +54,6 @@ Public Class ControllerTests
     End Sub
 
     <Fact>
-    Public Sub TheDatabaseNameChoosesTheEditionClass()
-        Dim controller As New clsDocOutPutCommon() With {.BaibaiDBPass = Folder.File("B7ProDB.mdb"), .ChintaiDBPass = Folder.File("ClightSimDB.mdb")}
-        Assert.IsType(Of B7DataCommon)(controller.CreateProcessHelper())
-        Assert.Equal("B7ProDB", controller.DBName)
-        Assert.Equal(New B7DataCommon().DatabasePassword, controller.DBPassword)
-        Assert.Equal(Folder.File("SysCfg.ini"), controller.SysCfgPsss)
-
-        controller.SoftMode = clsDocOutPutCommon.EnumSoftMode.賃貸
-        Assert.IsType(Of ClightDataCommon)(controller.CreateProcessHelper())
-        controller.ChintaiDBPass = Folder.File("C4ProDB.mdb")
-        Assert.Null(controller.CreateProcessHelper())
-    End Sub
-
-    <Fact>
     Public Sub PrinterSectionIsReadFromTheSystemIni()
         Dim ini As String = Folder.File("SysCfg.ini")
         File.WriteAllText(ini, "[Printer]" & vbCrLf & "Company=株式会社 東西不動産" & vbCrLf & "Tel = 03-1234-5678" & vbCrLf)

@@ -23,8 +23,8 @@ Public MustInherit Class ProgramTestBase
     Protected Function CreateDatabase(ByVal name As String, Optional ByVal series As String = TestDatabase.SERIES_RALVOVIK) As String
         Const B As String = " (物件番号, 物件名, 住所2, 地番, 価格, 借地期限年, 借地期限月, 西暦築年月, 計測方法, 土地面積, 徒歩, バス, メモ, 元付業者No, 客付業者No, オーナーNo) VALUES "
         Const T As String = " (物件番号, 物件名, 賃料, 共益費_管理費, 面積㎡, 西暦築年月, バス, メモ, 元付業者No, 客付業者No, オーナーNo) VALUES "
-        Return TestDatabase.Create(Folder.File(name),
-            "INSERT INTO バージョンマスタ VALUES ('" & series & "', '7', '1')",
+        Return TestDatabase.Create(Folder.File(name), series,
+            "INSERT INTO バージョンマスタ VALUES (@series, '7', '1')",
             "INSERT INTO データパスマスタ VALUES (1, 'himitsu')",
             "INSERT INTO 業者マスタ VALUES (10, '元付不動産', '03-1111-2222', '03-1111-3333', 'moto@example.com', 'http://moto.example.com', '090-1111-2222')",
             "INSERT INTO 業者マスタ VALUES (20, '大家 太郎', '03-5555-6666', NULL, NULL, NULL, NULL)",

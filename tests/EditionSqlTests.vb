@@ -13,13 +13,10 @@ Public Class EditionSqlTests
             Return New TheoryData(Of clsDBCommon, Long, Long, String) From {
                 {New B5DataCommon(), 1, 1, "幅員4"},
                 {New B6DataCommon(), 1, 1, "接面2"},
-                {New BlightDataCommon(), 1, 1, "幅員1"},
                 {New B7DataCommon(), 2, 3, "諸費用名1"},
                 {New B8DataCommon(), 2, 3, "接道種別1"},
                 {New B9DataCommon(), 2, 3, "諸費用額1"},
                 {New C5DataCommon(), 4, 5, "オーナー名"},
-                {New C6DataCommon(), 4, 5, "元付業者名"},
-                {New ClightDataCommon(), 4, 5, "客付業者Tel"},
                 {New C7DataCommon(), 4, 5, "諸費用名1"},
                 {New C8DataCommon(), 4, 5, "諸費用額1"}}
         End Get

@@ -11,8 +11,8 @@ Public Class OleDbHelperTests
     Private ReadOnly _builder As New OleDbConnectionStringBuildHelper()
 
     Public Sub New()
-        _builder.Database = TestDatabase.Create(_folder.File("B7ProDB.mdb"),
-            "INSERT INTO バージョンマスタ VALUES ('" & TestDatabase.SERIES_RALVOVIK & "', '7', '')",
+        _builder.Database = TestDatabase.Create(_folder.File("B7ProDB.mdb"), TestDatabase.SERIES_RALVOVIK,
+            "INSERT INTO バージョンマスタ VALUES (@series, '7', '')",
             "INSERT INTO 業者マスタ (業者番号, 業者名) VALUES (3, '山田不動産')")
         _builder.Password = "secret"
         _builder.Build(False)
@@ -86,8 +86,8 @@ Public Class OleDbHelperTests
             seriesName = checker.GetSeriesName()
         End Using
 
-        Dim other As String = TestDatabase.Create(_folder.File("C6ProDB.mdb"), "INSERT INTO バージョンマスタ VALUES ('KPNVKZ7QZLXH6DQ9D665', '', '5')")
-        Dim unknown As String = TestDatabase.Create(_folder.File("C7ProDB.mdb"), "INSERT INTO バージョンマスタ VALUES ('OTHER', '1', '2')")
+        Dim other As String = TestDatabase.Create(_folder.File("C6ProDB.mdb"), "KPNVKZ7QZLXH6DQ9D665", "INSERT INTO バージョンマスタ VALUES (@series, '', '5')")
+        Dim unknown As String = TestDatabase.Create(_folder.File("C7ProDB.mdb"), "OTHER", "INSERT INTO バージョンマスタ VALUES (@series, '1', '2')")
         Dim otherName As String = New SeriesChecker(other, "").GetSeriesName()
         Assert.NotEqual(seriesName, otherName)
         Assert.DoesNotContain("不明", seriesName & otherName)

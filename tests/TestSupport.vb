@@ -121,12 +121,14 @@ End Module
 Public Module TestDatabase
     Public Const SERIES_RALVOVIK As String = "NLSBD2TT5E05GLC0QBS5"
 
-    Public Function Create(ByVal file As String, ParamArray statements As String()) As String
+    ''' <summary>The statements take the series of バージョンマスタ as the parameter @series.</summary>
+    Public Function Create(ByVal file As String, ByVal series As String, ParamArray statements As String()) As String
         Dim schema As String = IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(TestDatabase).Assembly.Location), "schema.sql"))
         Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & file)
             cn.Open()
             Using cmd As Mono.Data.Sqlite.SqliteCommand = cn.CreateCommand()
                 cmd.CommandText = schema & String.Join(";" & vbLf, statements)
+                cmd.Parameters.AddWithValue("@series", series)
                 cmd.ExecuteNonQuery()
             End Using
         End Using
