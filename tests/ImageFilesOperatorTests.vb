@@ -63,7 +63,11 @@ Public Class ImageFilesOperatorTests
         Touch("B_jpeg\0\k12p0.jpg")
         Touch("B_html\4\k12p4.jpg")
         Touch("B_draw\k12p3.txt")
+        ' Property 123's movie and browse file are not property 12's.
+        Touch("B_html\a\k123pa.mp4")
+        Touch("B_html\a\k123pax.htm")
         Assert.Equal("1001100000000000000000000000", _op.GetCode(12, 0, 0, True, 0))
+        Assert.Equal("", _op.GetBrowseFile(12, 0, 0, True, 0))
         Assert.True(_op.FileExists(12, 0, "図面", 0, True, 0))
         Assert.False(_op.FileExists(12, 0, "写真1", 0, False, 0))
     End Sub

@@ -100,7 +100,7 @@ Public Class SeriesChecker
                 End If
             End If
 
-            dt.Dispose()
+            If dt IsNot Nothing Then dt.Dispose()
             Return _series
         Catch ex As System.Exception
             Logger.WarnOut("[SeriesChecker][Check->Catch]", ex, Nothing, "", 0)
@@ -134,7 +134,7 @@ Public Class SeriesChecker
                           IIf(dr("Miner").ToString() <> "", dr("Miner").ToString(), "0").ToString()
             End If
 
-            dt.Dispose()
+            If dt IsNot Nothing Then dt.Dispose()
             Return version
         Catch ex As System.Exception
             Logger.WarnOut("[SeriesChecker][GetVersion->Catch]", ex, Nothing, "", 0)
