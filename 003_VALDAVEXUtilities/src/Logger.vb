@@ -596,7 +596,7 @@ Public Class Logger
                                 If o IsNot Nothing Then
                                     GetObjectDump(writer, o, String.Format("{0}[{1}]", name, i), nest - 1)
                                 Else
-                                    .WriteLine(String.Format("(プロパティ[{0}]){1} = Nothing", nest.ToString, String.Format("{0}[{1}]", name, i)))
+                                    .WriteLine(String.Format("(プロパティ[{0}]){1} = Nothing", (nest - 1).ToString, String.Format("{0}[{1}]", name, i)))
                                 End If
                                 i += 1
                             Next

@@ -72,47 +72,56 @@ Public Class Mail
         ' All addresses and attachments are added before any network access, so a malformed
         ' address or a missing file throws before anything is sent.
         Dim message As MailMessage = New MailMessage
-        With message
-            'アドレスの設定
-            setAddressCollection(.To, toAddressList)
-            ' Nothing gives ArgumentNullException, and an empty string gives ArgumentException.
-            message.From = New MailAddress(fromAddress)
-            setAddressCollection(.CC, ccAddressList)
-            setAddressCollection(.Bcc, bccAddressList)
+        Dim smtp As SmtpClient = Nothing
+        Try
+            With message
+                'アドレスの設定
+                setAddressCollection(.To, toAddressList)
+                ' Nothing gives ArgumentNullException, and an empty string gives ArgumentException.
+                message.From = New MailAddress(fromAddress)
+                setAddressCollection(.CC, ccAddressList)
+                setAddressCollection(.Bcc, bccAddressList)
 
-            '添付ファイル名の設定
-            setAttachmentCollection(.Attachments, attachementFileNames)
+                '添付ファイル名の設定
+                setAttachmentCollection(.Attachments, attachementFileNames)
 
-            '各種設定
-            .SubjectEncoding = System.Text.Encoding.GetEncoding(subjectEncoding)
-            ' The names go to Encoding.GetEncoding, so an unknown name throws ArgumentException
-            ' before sending.
-            .BodyEncoding = System.Text.Encoding.GetEncoding(bodyEncoding)
-			.IsBodyHtml = isBodyHtml
-			.DeliveryNotificationOptions = deliveryNotificationOptions
-            .Priority = priority
-            .Subject = subject
-            .Body = body
-        End With
+                '各種設定
+                .SubjectEncoding = System.Text.Encoding.GetEncoding(subjectEncoding)
+                ' The names go to Encoding.GetEncoding, so an unknown name throws ArgumentException
+                ' before sending.
+                .BodyEncoding = System.Text.Encoding.GetEncoding(bodyEncoding)
+    			.IsBodyHtml = isBodyHtml
+    			.DeliveryNotificationOptions = deliveryNotificationOptions
+                .Priority = priority
+                .Subject = subject
+                .Body = body
+            End With
 
-        ' The default constructor also reads the mailSettings section of the application
-        ' configuration; the host and port set below override those values.
-        Dim smtp As SmtpClient = New SmtpClient
+            ' The default constructor also reads the mailSettings section of the application
+            ' configuration; the host and port set below override those values.
+            smtp = New SmtpClient
 
-        With smtp
-            .Host = smtpHostName
-            .Port = smtpPort
-            ' True sends the credentials of the account the process runs as. Only False uses the
-            ' user name and password given, even when both are empty.
-            .UseDefaultCredentials = useDefaultCredentials
-            If Not useDefaultCredentials Then
-                .Credentials = New Net.NetworkCredential(smtpUserName, smtpPassword)
-            End If
-            ' Send blocks until it is done. It throws SmtpException on server or network failure,
-            ' and InvalidOperationException when Host is empty or there is no recipient in To, CC
-            ' or BCC.
-            .Send(message)
-        End With
+            With smtp
+                .Host = smtpHostName
+                .Port = smtpPort
+                ' True sends the credentials of the account the process runs as. Only False uses the
+                ' user name and password given, even when both are empty.
+                .UseDefaultCredentials = useDefaultCredentials
+                If Not useDefaultCredentials Then
+                    .Credentials = New Net.NetworkCredential(smtpUserName, smtpPassword)
+                End If
+                ' Send blocks until it is done. It throws SmtpException on server or network failure,
+                ' and InvalidOperationException when Host is empty or there is no recipient in To, CC
+                ' or BCC.
+                .Send(message)
+            End With
+        Finally
+            ' The attachments keep their files open until they are disposed, whether or not the send
+            ' succeeded; mono's MailMessage.Dispose leaves them open, so they are disposed here too.
+            message.Attachments.Dispose()
+            message.Dispose()
+            If smtp IsNot Nothing Then smtp.Dispose()
+        End Try
 
     End Sub
 

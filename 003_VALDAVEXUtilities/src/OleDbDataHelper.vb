@@ -65,7 +65,7 @@ Public Class OleDbDataHelper
                Throw New System.ArgumentException("接続文字列が設定されていません。")
            End If
 
-           Dim cn As OleDbConnection = _connection
+           Dim cn As OleDbConnection = If(_refconn, _connection, Nothing)
            Try
                ' A supplied connection is never opened here, so the caller must open it first.
                If (Not _refconn) Then
@@ -92,7 +92,7 @@ Public Class OleDbDataHelper
            Finally
                ' Only a connection created in this call is closed. A supplied connection is left
                ' open for its owner.
-               If Not _refconn Then
+               If Not _refconn AndAlso cn IsNot Nothing Then
                    If cn.State = ConnectionState.Open Then
                        cn.Close()
                    End If
@@ -115,7 +115,7 @@ Public Class OleDbDataHelper
            If (Not _refconn) AndAlso _connectionString = String.Empty Then
                Throw New System.ArgumentException("接続文字列が設定されていません。")
            End If
-           Dim cn As OleDbConnection = _connection
+           Dim cn As OleDbConnection = If(_refconn, _connection, Nothing)
 
            Try
                If (Not _refconn) Then
@@ -142,7 +142,7 @@ Public Class OleDbDataHelper
                Call Logger.WarnOut("[OleDbDataHelper][SelectQuery->Catch]", ex, Nothing, "", 0)
                Throw ex
            Finally
-               If Not _refconn Then
+               If Not _refconn AndAlso cn IsNot Nothing Then
                    If cn.State = ConnectionState.Open Then
                        cn.Close()
                    End If
