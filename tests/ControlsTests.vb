@@ -26,11 +26,11 @@ Public Class ControlsTests
         TypeChars(box, "-1a2;+")
         Assert.Equal("-12+", box.Text)
 
-        ' Denied characters lose even against user-defined ones, which are copied when the type is set.
+        ' Denied characters lose even against user-defined ones, which may be set after the type, as the
+        ' designer writes them.
         box.Text = ""
-        box.DefineChars = "ab;"
         box.AvailableType = RLTextBox.EnumAvailableType.UserDefine
-        box.DefineChars = "abc"
+        box.DefineChars = "ab;"
         TypeChars(box, "abc;" & vbBack)
         Assert.Equal("a", box.Text)
 
@@ -68,12 +68,14 @@ Public Class ControlsTests
     <Fact>
     Public Sub ReadOnlyTextBoxSwapsItsMenu()
         Dim box As RLTextBox = Add(New RLTextBox() With {.Text = "固定"})
+        Dim menu As New ContextMenu(New MenuItem() {New MenuItem("貼り付け")})
+        box.ContextMenu = menu
         box.ReadOnly = True
         Assert.True(box.ReadOnly)
         Assert.Empty(box.ContextMenu.MenuItems)
         box.ReadOnly = False
         Assert.False(box.ReadOnly)
-        Assert.Null(box.ContextMenu)
+        Assert.Same(menu, box.ContextMenu)
     End Sub
 
     <Fact>
@@ -90,13 +92,23 @@ Public Class ControlsTests
         CallMember(combo, "OnLeave", EventArgs.Empty)
         Assert.Equal("12.50", combo.Text)
 
-        ' Read-only swallows every key and restores the user's look when lifted.
+        ' User-defined characters may be set after the type, as the designer writes them.
+        combo.AvailableType = RLComboBox.EnumAvailableType.UserDefine
+        combo.DefineChars = "5"
+        Assert.True(handled("a"c))
+        Assert.False(handled("5"c))
+
+        ' Read-only swallows every key and restores the user's look and menu when lifted.
+        Dim menu As New ContextMenu()
+        combo.ContextMenu = menu
         combo.DropDownStyle = ComboBoxStyle.DropDownList
         combo.ReadOnly = True
         Assert.True(handled("5"c))
         Assert.Equal(ComboBoxStyle.DropDown, combo.DropDownStyle)
+        Assert.NotSame(menu, combo.ContextMenu)
         combo.ReadOnly = False
         Assert.Equal(ComboBoxStyle.DropDownList, combo.DropDownStyle)
+        Assert.Same(menu, combo.ContextMenu)
         Assert.False(handled("5"c))
     End Sub
 
@@ -147,6 +159,9 @@ Public Class ControlsTests
         Dim headerCell As Rectangle = grid.GetCellDisplayRectangle(0, -1, False)
         Dim shade As Color = bmp.GetPixel(headerCell.X + headerCell.Width \ 2, headerCell.Bottom - 4)
         Assert.True(shade.B > shade.R + 10, shade.ToString())
+        ' Below the last row, row-height bands are ruled across the whole width.
+        Dim lastBottom As Integer = grid.GetRowDisplayRectangle(grid.RowCount - 1, False).Bottom
+        Assert.Equal(table.GridColor.ToArgb(), bmp.GetPixel(grid.Width - 10, lastBottom + grid.RowTemplate.Height).ToArgb())
 
         ' The third row's header carries its number only when numbering is on.
         Dim header As Rectangle = grid.GetCellDisplayRectangle(-1, 2, False)

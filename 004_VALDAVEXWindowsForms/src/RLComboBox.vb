@@ -55,7 +55,7 @@ Public Class RLComboBox
     'InitializeComponent() 呼び出しの後で初期化を追加します。
     _contextMenu = Me.ContextMenu
     ' These saved values are what ReadOnly = False restores. The change handlers keep all but
-    ' _contextMenu current; the context menu is captured only here.
+    ' _contextMenu current; the context menu is captured again whenever ReadOnly is set while off.
     _dropDownStyle = Me.DropDownStyle
     _backColor = Me.BackColor
     _imeMode = Me.ImeMode
@@ -164,9 +164,9 @@ Public Class RLComboBox
 
       'ユーザー定義でない場合、既に定義されている定義文字列を消去する
       If Value <> EnumAvailableType.UserDefine Then
-        ' A UserDefine set keeps DefineChars and copies it into _permitedChars below. The
-        ' DefineChars setter only stores the value, so DefineChars must be set before
-        ' AvailableType. If it is empty, every character not in DeniedChars is accepted.
+        ' A UserDefine set keeps DefineChars and copies it into _permitedChars below, and
+        ' DefineChars set later under UserDefine is copied too, so the two can be set in either
+        ' order. If it is empty, every character not in DeniedChars is accepted.
         DefineChars = String.Empty
       End If
 
@@ -243,6 +243,7 @@ Public Class RLComboBox
     End Get
     Set(ByVal Value As String)
       _defineChars = Value
+      If _availableType = EnumAvailableType.UserDefine Then _permitedChars = Value
     End Set
   End Property
   Protected _defineChars As String = String.Empty
@@ -300,6 +301,8 @@ Public Class RLComboBox
       ' the read-only look as the user's own settings, so turning ReadOnly off can bring back the
       ' earlier values.
       _changeCancel = True
+      ' While ReadOnly is off, the menu shown is the user's, which ReadOnly = False restores.
+      If Not _readOnly Then _contextMenu = Me.ContextMenu
 
       If Value Then
         'コンテキストメニューを非表示に

@@ -10,6 +10,7 @@ Partial Class RLDataGridView
         If Not (components Is Nothing) Then
           components.Dispose()
         End If
+        _columnChooser.Dispose() : _checkedListBox.Dispose()
       End If
     Finally
       MyBase.Dispose(disposing)

@@ -165,26 +165,29 @@ Public Class RLDataGridView
   End Sub
 
   Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
-        ' Any exception while drawing the filler lines is dropped, so the base paint below always
-        ' runs.
+        ' The base paint runs first, so its background does not cover the filler lines drawn
+        ' below. Any exception while drawing them is dropped.
+        MyBase.OnPaint(e)
         Try
             If _allowApplyRenderer Then
                 Dim rowHeight As Integer = MyBase.RowTemplate.Height
-                Dim columnHeaderHeight As Integer = MyBase.ColumnHeadersHeight + 1
+                ' The last row's rectangle is in control coordinates, and empty (bottom 0) while
+                ' that row is scrolled out of view.
                 Dim lastDrawnPosition As Integer = Me.GetRowDisplayRectangle(Me.RowCount - 1, False).Bottom
                 Dim colorTable As New OfficeStyleColorTable
-                If lastDrawnPosition < Me.Height Then
+                If lastDrawnPosition > 0 AndAlso lastDrawnPosition < Me.Height Then
 
                     ' This outlines row-height bands below the last row, down to the control's
                     ' height, so the empty area looks like ruled rows.
-                    For i As Integer = (lastDrawnPosition + columnHeaderHeight) To Me.Height Step rowHeight
-                        e.Graphics.DrawRectangle(New Pen(colorTable.GridColor), New Rectangle(0, i, Me.Width, rowHeight))
-                    Next
+                    Using gridPen As New Pen(colorTable.GridColor)
+                        For i As Integer = lastDrawnPosition To Me.Height Step rowHeight
+                            e.Graphics.DrawRectangle(gridPen, New Rectangle(0, i, Me.Width, rowHeight))
+                        Next
+                    End Using
                 End If
             End If
         Catch ex As Exception
         End Try
-        MyBase.OnPaint(e)
   End Sub
 
   Protected Overrides Sub OnCellPainting(ByVal e As DataGridViewCellPaintingEventArgs)
@@ -243,6 +246,7 @@ Public Class RLDataGridView
       .FillRectangle(lowerHalfPainter, lowerRectFrame)
       .DrawRectangle(borderBoxPainter, e.CellBounds)
     End With
+    upperHalfPainter.Dispose() : lowerHalfPainter.Dispose() : borderBoxPainter.Dispose() : fmt.Dispose()
   End Sub
 
   Protected Sub DrawCell(ByVal e As DataGridViewCellPaintingEventArgs)
@@ -278,7 +282,9 @@ Public Class RLDataGridView
       cellBackColor = colorTable.ColumnHeaderMidColor2
     End If
     With e.Graphics
-      .FillRectangle(New SolidBrush(cellBackColor), e.CellBounds)
+      Using cellBrush As New SolidBrush(cellBackColor)
+        .FillRectangle(cellBrush, e.CellBounds)
+      End Using
       Dim renderer As New OfficeStyleRenderer
       If e.State = (DataGridViewElementStates.Visible Or DataGridViewElementStates.Selected Or DataGridViewElementStates.Displayed) Then
         renderer.Fill3DRectangle(e.CellBounds, OfficeStyleRenderer.RenderingMode.Office2007OrangeHover, e.Graphics)
@@ -296,6 +302,7 @@ Public Class RLDataGridView
       ' continue past the last row.
       .DrawRectangle(borderBoxPainter, New Rectangle(e.CellBounds.X, e.CellBounds.Y, e.CellBounds.Width, Me.Height))
     End With
+    borderBoxPainter.Dispose()
   End Sub
 #End Region
 

@@ -24,8 +24,7 @@ Public Class RLTextBox
 #Region " コンストラクタ "
     Public Sub New()
         InitializeComponent()
-        ' Only the menu present at construction is kept, and ReadOnly = False restores it. A
-        ' menu assigned after construction is replaced at that point.
+        ' The menu present while ReadOnly is off is kept, and ReadOnly = False restores it.
         Me._contextMenu = Me.ContextMenu
     End Sub
 #End Region
@@ -162,10 +161,9 @@ Public Class RLTextBox
                     Me._permitedChars = sb
                 Case EnumAvailableType.Date
                     Me._permitedChars = "0123456789/"
-                ' The permitted set copies DefineChars at this moment, so DefineChars must be
-                ' set before AvailableType becomes UserDefine. Later changes to DefineChars
-                ' take effect only when AvailableType is assigned again, and an empty
-                ' DefineChars means no permit filter.
+                ' The permitted set copies DefineChars at this moment, and DefineChars set
+                ' later under UserDefine is copied too, so the two can be set in either order.
+                ' An empty DefineChars means no permit filter.
                 Case EnumAvailableType.UserDefine
                     Me._permitedChars = Me.DefineChars
                 ' An empty set turns the permit filter off, so None, HalfChar and FullChar are
@@ -190,6 +188,7 @@ Public Class RLTextBox
 
         Set(ByVal Value As String)
             Me._defineChars = Value
+            If Me._availableType = EnumAvailableType.UserDefine Then Me._permitedChars = Value
         End Set
     End Property
 
@@ -234,7 +233,9 @@ Public Class RLTextBox
             Return MyBase.ReadOnly
         End Get
         Set(ByVal Value As Boolean)
-            ' An empty menu hides the standard edit menu while the box is read-only.
+            ' An empty menu hides the standard edit menu while the box is read-only. While it is
+            ' not, the menu shown is the user's, which ReadOnly = False restores.
+            If Not MyBase.ReadOnly Then Me._contextMenu = Me.ContextMenu
             If Value = True Then
                 '読み取り専用にする時
                 Me.ContextMenu = New ContextMenu
