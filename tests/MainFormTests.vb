@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports DocOutput
 
@@ -79,6 +80,57 @@ Public Class MainFormTests
             form.cmbDocType_B2.SelectedIndex = 0
             CallMember(form.cmbDocType_B2, "OnDropDownClosed", EventArgs.Empty)
             Assert.Equal(paths(0), form.rtbDesignPath_B2.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Clicks 保存 and answers mono's save dialog with the file name, then closes the message box that
+    ''' follows and returns its text (Nothing when none came).
+    ''' </summary>
+    Private Function SaveAs(ByVal form As Main, ByVal fileName As String) As String
+        Const Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim dialog As Form = CType(GetType(CommonDialog).GetField("form", Hidden).GetValue(form.SaveFileDialog1), Form)
+        Dim message As String = Nothing
+        Dim answered As Boolean = False
+        Dim timer As New Timer() With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                                   If box IsNot Nothing Then
+                                       message = CStr(box.GetType().GetField("msgbox_text", Hidden).GetValue(box))
+                                       box.Close()
+                                   ElseIf Not answered AndAlso dialog.Visible Then
+                                       answered = True
+                                       CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(form.SaveFileDialog1), ComboBox).Text = fileName
+                                       CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(form.SaveFileDialog1), Button).PerformClick()
+                                   End If
+                               End Sub
+        timer.Start()
+        form.btnOutXlsx.PerformClick()
+        timer.Dispose()
+        Return message
+    End Function
+
+    <Fact>
+    Public Sub SavingWritesTheFilledTemplateAndReportsAFailure()
+        Dim controller As clsDocOutPutCommon = StartController(clsDocOutPutCommon.EnumSoftMode.売買, CreateDatabase("B7ProDB.mdb"), "")
+        Dim template As String = Folder.File("契約書.xls")
+        Dim book As New NPOI.HSSF.UserModel.HSSFWorkbook()
+        book.CreateSheet("帳票").CreateRow(0).CreateCell(0).SetCellValue("[[ %物件名% ]]")
+        Using stream As New FileStream(template, FileMode.Create)
+            book.Write(stream)
+        End Using
+        controller.ListPath(clsDocOutPutCommon.EnumListCategory.契約書)(0) = template
+        Using form As New Main()
+            form.Show()
+            form.txtEstNo.Text = "2"
+
+            Assert.Null(SaveAs(form, Folder.File("out.xls")))
+            Using stream As New FileStream(Folder.File("out.xls"), FileMode.Open)
+                Assert.Equal("売家B", New NPOI.HSSF.UserModel.HSSFWorkbook(stream).GetSheet("帳票").GetRow(0).GetCell(0).StringCellValue)
+            End Using
+
+            ' No one can create a file in /proc: the failure is told, not dropped.
+            Assert.StartsWith("帳票を出力できませんでした。", SaveAs(form, "/proc/out.xls"))
         End Using
     End Sub
 End Class

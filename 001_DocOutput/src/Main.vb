@@ -290,7 +290,8 @@ Public Class Main
                     End If
             End Select
         Catch ex As Exception
-
+            ' A failed preview or save (a locked or read-only file, say) is told, not dropped.
+            MessageBox.Show("帳票を出力できませんでした。" & vbCrLf & ex.Message, "帳票プレビュー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
         clsCode = Nothing

@@ -75,7 +75,15 @@ Public Class frmSeikyu
             .Page.Begin("合計請求書", "1")
 
             '// データを設定する
-            SetData()
+            Try
+                SetData()
+            Catch ex As Exception
+                ' An amount that is empty or not a number stops here: the started report is
+                ' cancelled and the user told.
+                .Out.Cancel()
+                MessageBox.Show("データを設定できませんでした。" & vbCrLf & ex.Message, "VB-Report 6.0 for .NET")
+                Exit Sub
+            End Try
 
             '// ページ終了
             .Page.End()
@@ -124,7 +132,15 @@ Public Class frmSeikyu
             .Page.Begin("合計請求書", "1")
 
             '// データを設定する
-            SetData()
+            Try
+                SetData()
+            Catch ex As Exception
+                ' An amount that is empty or not a number stops here: the started report is
+                ' cancelled and the user told.
+                .Out.Cancel()
+                MessageBox.Show("データを設定できませんでした。" & vbCrLf & ex.Message, "VB-Report 6.0 for .NET")
+                Exit Sub
+            End Try
 
             '// ページ終了
             .Page.End()
