@@ -90,8 +90,8 @@ Public Class Mail
                 ' The names go to Encoding.GetEncoding, so an unknown name throws ArgumentException
                 ' before sending.
                 .BodyEncoding = System.Text.Encoding.GetEncoding(bodyEncoding)
-    			.IsBodyHtml = isBodyHtml
-    			.DeliveryNotificationOptions = deliveryNotificationOptions
+				.IsBodyHtml = isBodyHtml
+				.DeliveryNotificationOptions = deliveryNotificationOptions
                 .Priority = priority
                 .Subject = subject
                 .Body = body
