@@ -28,13 +28,13 @@ Public Structure StrImagesState
     Me.newSyubetu = -1
     Me.newBunrui = -1
     Me.newMember = -1
-    Me.newPubs = CType(Array.CreateInstance(GetType(Boolean), 28), Boolean())
-    Me.newFiles = CType(Array.CreateInstance(GetType(String), 28), String())
+    Me.newPubs = New Boolean(ImageFilesOperator.MaxCount - 1) {}
+    Me.newFiles = New String(ImageFilesOperator.MaxCount - 1) {}
     Me.oldSyubetu = -1
     Me.oldBunrui = -1
     Me.oldMember = -1
-    Me.oldPubs = CType(Array.CreateInstance(GetType(Boolean), 28), Boolean())
-    Me.oldFiles = CType(Array.CreateInstance(GetType(String), 28), String())
+    Me.oldPubs = New Boolean(ImageFilesOperator.MaxCount - 1) {}
+    Me.oldFiles = New String(ImageFilesOperator.MaxCount - 1) {}
   End Sub
 
   ''' <summary>
@@ -604,7 +604,7 @@ Public Class ImageFilesOperator
   ByVal destmember As Integer)
 
     ' srcpubs and destpubs need at least 28 entries, one per index.
-    For cnt As Integer = 0 To 27
+    For cnt As Integer = 0 To MaxCount - 1
       Me.Move(identity, syubetu, cnt, srcbunrui, destbunrui, srcpubs(cnt), destpubs(cnt), srcmember, destmember)
     Next
 
@@ -733,7 +733,7 @@ Public Class ImageFilesOperator
   ByVal srcmember As Integer,
   ByVal destmember As Integer)
 
-    For cnt As Integer = 0 To 27
+    For cnt As Integer = 0 To MaxCount - 1
       Me.Rename(identity, srcsyubetu, destsyubetu, cnt, srcbunrui, destbunrui, srcpubs(cnt), destpubs(cnt), srcmember, destmember)
     Next
 
@@ -1038,7 +1038,7 @@ Public Class ImageFilesOperator
     Try
       'htmlファイルを読み込み、Albumパラメータを動画ファイル名に置換し
       'htmlファイルを出力する 
-      Dim strcic_pagent_exepace As String = Me.GetMovieFile(identity, syubetu, bunrui, pubs, member)
+      Dim movieFile As String = Me.GetMovieFile(identity, syubetu, bunrui, pubs, member)
       Using sr As New StreamReader(destpath, Encoding.GetEncoding("shift_jis"))
         Dim data As String = sr.ReadToEnd() : sr.Close()
         ' Matches a whole <param name="Album" ...> tag, with optional quotes around Album and at
@@ -1046,7 +1046,7 @@ Public Class ImageFilesOperator
         ' '/', so a tag closed with '/>' is left unchanged. The whole tag is replaced, which drops
         ' any other attributes it had.
         Dim pattern As String = "<param\s+name\s?=\s?[\""']?Album[\""']?\s+[^!/>]*?>"
-        Dim replacement As String = "<param name=""Album"" value=""" + strcic_pagent_exepace + """>"
+        Dim replacement As String = "<param name=""Album"" value=""" + movieFile + """>"
         data = Regex.Replace(data, pattern, replacement, RegexOptions.IgnoreCase Or RegexOptions.Multiline)
 
         Using sw As New StreamWriter(destpath, False, Encoding.GetEncoding("shift_jis"))
