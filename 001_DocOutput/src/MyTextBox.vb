@@ -23,9 +23,9 @@ Public Class MyTextBox
     '''ウィンドウメッセージを処理するためにオーバーライドします
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        ' 258 is WM_CHAR and 770 is WM_PASTE; other messages go straight to the base handler.
+        ' Only WM_CHAR and WM_PASTE are filtered; other messages go straight to the base handler.
         Select Case m.Msg
-            Case 258 'WM_CHAR
+            Case &H102 'WM_CHAR
                 Dim e As New KeyPressEventArgs(ChrW(m.WParam.ToInt32()))
                 Me.OnChar(e)
                 ' Returning without calling the base handler drops the character.
@@ -33,7 +33,7 @@ Public Class MyTextBox
                     Return
                 End If
                 Exit Select
-            Case 770 'WM_PASTE
+            Case &H302 'WM_PASTE
                 ' Paste is filtered only when permits are set; with an empty list, typing rejects
                 ' all printable characters but pasting is left unfiltered.
                 If PermitChars IsNot Nothing AndAlso PermitChars.Length > 0 Then
@@ -89,8 +89,8 @@ Public Class MyTextBox
     ''' <summary>
     '''shared関数
     ''' </summary>
-    Private Shared Function GetPermitedString(stTarget As String, chPermits As Char(), strInputText As String) As [String]
-        Dim strOutString As [String] = [String].Empty
+    Private Shared Function GetPermitedString(stTarget As String, chPermits As Char(), strInputText As String) As String
+        Dim strOutString As String = String.Empty
         For Each chTarget As Char In stTarget
             If MyTextBox.HasPermitChars(chTarget, chPermits, strInputText) Then
                 If chTarget = "."c Then

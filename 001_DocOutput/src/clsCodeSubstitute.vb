@@ -1,6 +1,5 @@
 Imports System.Data.OleDb
 Imports System.Text.RegularExpressions
-Imports VALDAVEX.Business.ProgressBar
 
 ''' <summary>
 ''' Replaces "[[ %key% ]]" placeholders in worksheet cells with company, property, customer and
@@ -81,7 +80,7 @@ Public Class clsCodeSubstitute
         Dim iRow As Integer
         Dim iCol As Integer
 
-        Dim blbundriry As Boolean
+        Dim blnReplaced As Boolean
 
         _xlsxreport = oXlsxReportCtrl
         _xlsreport = oXlsReportCtrl
@@ -107,15 +106,15 @@ Public Class clsCodeSubstitute
                     Case EnumSpecificationExcel.Xls
                         ' A cell without a key is skipped here, so it is not written back.
                         strCellData = CStr(_xlsreport.Pos(iCol, iRow).Value)
-                        blbundriry = SubStitueMain(strCellData)
-                        If Not blbundriry Then
+                        blnReplaced = SubStitueMain(strCellData)
+                        If Not blnReplaced Then
                             Continue For
                         End If
                         _xlsreport.Pos(iCol, iRow).Value = strCellData
                     Case EnumSpecificationExcel.Xlsx
                         strCellData = CStr(_xlsxreport.Pos(iCol, iRow).Value)
-                        blbundriry = SubStitueMain(strCellData)
-                        If blbundriry Then
+                        blnReplaced = SubStitueMain(strCellData)
+                        If blnReplaced Then
                             _xlsxreport.Pos(iCol, iRow).Value = strCellData
                         End If
                 End Select

@@ -202,9 +202,9 @@ Public Class frmSeikyu
     End Sub
     Private Sub SetDataEx()
 
-        Dim [cDate] As clsCodeSubstitute = New clsCodeSubstitute
+        Dim clsCode As clsCodeSubstitute = New clsCodeSubstitute
 
-        [cDate] = Nothing
+        clsCode = Nothing
 
     End Sub
 
