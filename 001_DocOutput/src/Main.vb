@@ -53,7 +53,7 @@ Public Class Main
         Using frm As New fConSet
             If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 ' When blnFirstFlag is set and the edition changed, the edition combo is realigned
-                ' with SoftMode, and its index change reconnects through ComboBox5_TextChanged.
+                ' with SoftMode, and its index change reconnects through ComboBox5_SelectedIndexChanged.
                 ' Otherwise only the database configuration is reloaded.
                 If My.Application.Controller.blnFirstFlag = True AndAlso ComboBox5.SelectedIndex <> My.Application.Controller.SoftMode Then
                     ComboBox5.SelectedIndex = My.Application.Controller.SoftMode
@@ -65,7 +65,7 @@ Public Class Main
 
     End Sub
 
-    Private Sub RlTextBox1_Click(sender As Object, e As EventArgs) Handles btnReference_B4.Click, btnReference_B3.Click, btnReference_B2.Click, btnReference_B1.Click, btnReference_C4.Click, btnReference_C3.Click, btnReference_C2.Click, btnReference_C1.Click
+    Private Sub btnReference_Click(sender As Object, e As EventArgs) Handles btnReference_B4.Click, btnReference_B3.Click, btnReference_B2.Click, btnReference_B1.Click, btnReference_C4.Click, btnReference_C3.Click, btnReference_C2.Click, btnReference_C1.Click
         Dim rtbTarget As RLTextBox = Nothing
         Dim btn As Button = CType(sender, Button)
 
@@ -302,7 +302,7 @@ Public Class Main
     ''' This loads the stored path for the newly chosen document type. cmb.Tag holds the category
     ''' set by ListCategoryComboInit.
     ''' </summary>
-    Private Sub ComboBox1_DropDownClosed(sender As Object, e As EventArgs) Handles cmbDocType_B1.DropDownClosed, cmbDocType_B2.DropDownClosed, cmbDocType_B3.DropDownClosed, cmbDocType_B4.DropDownClosed, cmbDocType_C1.DropDownClosed, cmbDocType_C2.DropDownClosed, cmbDocType_C3.DropDownClosed, cmbDocType_C4.DropDownClosed
+    Private Sub cmbDocType_DropDownClosed(sender As Object, e As EventArgs) Handles cmbDocType_B1.DropDownClosed, cmbDocType_B2.DropDownClosed, cmbDocType_B3.DropDownClosed, cmbDocType_B4.DropDownClosed, cmbDocType_C1.DropDownClosed, cmbDocType_C2.DropDownClosed, cmbDocType_C3.DropDownClosed, cmbDocType_C4.DropDownClosed
         Dim cmb As ComboBox = CType(sender, ComboBox)
         If My.Application.Controller.SoftMode = clsDocOutPutCommon.EnumSoftMode.売買 Then
             Select Case CInt(cmb.Tag)
@@ -408,8 +408,6 @@ Public Class Main
     ''' <remarks></remarks>
     Private Sub ResetDBConfigration()
 
-        Dim blnIdx As Boolean = True
-
         My.Application.Controller.ResetPassConfigration()
 
         'パスワードを使用するかしないかにでDBの接続方法が変わる
@@ -441,8 +439,8 @@ Public Class Main
 
         Dim strAry As String = String.Empty
 
-        ' For example, DBName "ProDBB6" becomes "B6", fails Like "C*", and shows "売買Ver6", while
-        ' "SimDBC6" becomes "C6" and shows "賃貸Ver6". Every "B" or "C" left in the name is
+        ' For example, DBName "B6ProDB" becomes "B6", fails Like "C*", and shows "売買Ver6", while
+        ' "C6ProDB" becomes "C6" and shows "賃貸Ver6". Every "B" or "C" left in the name is
         ' replaced, not only the first.
         strAry = Replace(My.Application.Controller.DBName, "ProDB", "")
         strAry = Replace(strAry, "SimDB", "")
@@ -450,7 +448,7 @@ Public Class Main
         Select Case strAry Like "C*"
             Case False
                 strAry = Replace(strAry, "B", "売買Ver")
-            Case blnIdx
+            Case True
                 strAry = Replace(strAry, "C", "賃貸Ver")
             Case Else
                 strAry = ""
@@ -518,7 +516,7 @@ Public Class Main
         ListCategoryComboInit(cmbDocType_C3, clsDocOutPutCommon.EnumListCategory.承諾書, clsDocOutPutCommon.EnumSoftMode.賃貸)
         ListCategoryComboInit(cmbDocType_C4, clsDocOutPutCommon.EnumListCategory.報告書, clsDocOutPutCommon.EnumSoftMode.賃貸)
 
-        ' RlTextBox1_Click reads these Tags as 0 to 3 to pick the list to update.
+        ' btnReference_Click reads these Tags as 0 to 3 to pick the list to update.
         Me.rtbDesignPath_B1.Tag = clsDocOutPutCommon.EnumListCategory.契約書
         Me.rtbDesignPath_B2.Tag = clsDocOutPutCommon.EnumListCategory.重説
         Me.rtbDesignPath_B3.Tag = clsDocOutPutCommon.EnumListCategory.承諾書
@@ -546,7 +544,7 @@ Public Class Main
         rtbDesignPath_C3.Text = My.Application.Controller.ListPath_C(clsDocOutPutCommon.EnumListCategory.承諾書)(0)
         rtbDesignPath_C4.Text = My.Application.Controller.ListPath_C(clsDocOutPutCommon.EnumListCategory.報告書)(0)
 
-        ' This is set last. Changing the index from its unset state raises ComboBox5_TextChanged,
+        ' This is set last. Changing the index from its unset state raises ComboBox5_SelectedIndexChanged,
         ' which connects again for this mode and shows only the matching group box, since both
         ' boxes share one location.
         Me.ComboBox5.SelectedIndex = My.Application.Controller.SoftMode
@@ -613,7 +611,7 @@ Public Class Main
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ComboBox5_TextChanged(sender As Object, e As EventArgs) Handles ComboBox5.SelectedIndexChanged
+    Private Sub ComboBox5_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox5.SelectedIndexChanged
 
         ' The item order in ComboBox5 (売買版, 賃貸版) must match the EnumSoftMode values. The index is
         ' stored as the mode here, and ControlInit and btnConSet_Click write the mode back as the
@@ -649,22 +647,18 @@ Public Class Main
 
     End Sub
 
-    Private Sub RlTextBox_TextChanged(sender As Object, e As EventArgs) Handles rtbDesignPath_B1.TextChanged, rtbDesignPath_B2.TextChanged, rtbDesignPath_B3.TextChanged, rtbDesignPath_B4.TextChanged, rtbDesignPath_C1.TextChanged, rtbDesignPath_C2.TextChanged, rtbDesignPath_C3.TextChanged, rtbDesignPath_C4.TextChanged
+    Private Sub rtbDesignPath_TextChanged(sender As Object, e As EventArgs) Handles rtbDesignPath_B1.TextChanged, rtbDesignPath_B2.TextChanged, rtbDesignPath_B3.TextChanged, rtbDesignPath_B4.TextChanged, rtbDesignPath_C1.TextChanged, rtbDesignPath_C2.TextChanged, rtbDesignPath_C3.TextChanged, rtbDesignPath_C4.TextChanged
         Dim ctl As RLTextBox = CType(sender, RLTextBox)
         ' The caret moves to the end so that the file-name end of a long right-aligned path stays
         ' in view.
         ctl.SelectionStart = ctl.Text.Length
     End Sub
 
-    Private Sub ComboBox5_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox5.SelectedIndexChanged
-
-    End Sub
-
     ''' <summary>
     ''' This handles KeyDown, so any key clears the account grid, even one that leaves the number
     ''' unchanged. Accounts must then be fetched again for the new number.
     ''' </summary>
-    Private Sub txtEstNo_TextChanged(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtEstNo.KeyDown
+    Private Sub txtEstNo_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtEstNo.KeyDown
         DataGridView1.DataSource = Nothing
     End Sub
 

@@ -144,7 +144,7 @@ Partial Public Class fConSet
     End Function
 
 
-    Private Sub ComboBox5_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox5.SelectedIndexChanged
+    Private Sub ComboBox5_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox5.SelectedIndexChanged
         ' The index is cast directly, so item order must match the enum values.
         My.Application.Controller.SoftMode = CType(ComboBox5.SelectedIndex, clsDocOutPutCommon.EnumSoftMode)
 
