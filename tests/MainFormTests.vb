@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports DocOutput
 
 ''' <summary>
-''' The main form's jobs as a user runs them: the form shown, its buttons clicked and its combos chosen,
+''' The main form as a user runs it: the form shown, its buttons clicked and its combos chosen,
 ''' the dialogs they open answered from here.
 ''' </summary>
 Public Class MainFormTests
