@@ -80,7 +80,6 @@ Public Class SeriesChecker
             _connStrBuilder.Build(False)
 
             ' DB接続
-            dt = New DataTable()
             ' OleDbDataHelper is used through its type name, so its connection string is
             ' shared by every caller; it is set again right before each query so this file's
             ' database is the one read.
@@ -121,7 +120,6 @@ Public Class SeriesChecker
             _connStrBuilder.Build(False)
 
             ' DB接続
-            dt = New DataTable()
             OleDbDataHelper.ConnectionString = _connStrBuilder.ConnectionString
             dt = OleDbDataHelper.SelectQuery("SELECT * FROM バージョンマスタ")
 
