@@ -5,4 +5,4 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 export MONO_REGISTRY_PATH="$PWD/stubs/registry"
-exec mono 001_DocOutput/src/bin/Release/net48/DocOutput.exe "$@"
+exec mono DocOutput/bin/Release/net48/DocOutput.exe "$@"
